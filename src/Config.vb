@@ -38,6 +38,7 @@ Friend Class Config
         INIWrite("Config", "LastProfile", LastProfile)
         INIWrite("Config", "ModeContacts", ModeContacts)
         INIWrite("Config", "CheckRefresh", IIf(CheckRefresh, "1", "0"))
+        INIWrite("Config", "MoreThanOne", IIf(MoreThanOne, "1", "0"))
         INIWrite("Config", "SpecialGroup", IIf(SpecialGroup, "1", "0"))
     End Sub
     ''' <summary>

@@ -1,0 +1,25 @@
+Public Class PlugInTests
+
+    <Fact>
+    Public Sub ButtonComesWithTheViewInTheRegistrysLanguageAndGoesAtLogoff()
+        Dim session As New Session("DE")
+        session.App.ShowView(Nothing)
+        Dim bar As Act.UI.Core.CommandBar = session.App.Explorer.CommandBarCollection("Contact Detail Toolbar")
+        Assert.Equal("CompanyBuilder - Erstellt neue Firmen für noch nicht zugewiesene Kontakte.", bar.ControlCollection("CompanyBuilder").ToolTipText)
+        session.App.Logoff()
+        Assert.Null(bar.ControlCollection("CompanyBuilder"))
+        Assert.False(session.App.RunCommand("CompanyBuilder"))
+    End Sub
+
+    <Fact>
+    Public Sub ClickWithKeyNotValidShowsTheLicenceMessageThenTheWindow()
+        Dim session As New Session("US")
+        session.App.ShowView(Nothing)
+        session.AM.gLicenser.KeyNotValid = True
+        Dim seen As List(Of Form) = Session.Dialogs(Sub() session.App.RunCommand("CompanyBuilder"))
+        Assert.Equal(2, seen.Count)
+        Assert.Equal("Company Builder", seen(0).Text)
+        Assert.IsType(Of formMain)(seen(1))
+    End Sub
+
+End Class
