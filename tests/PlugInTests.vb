@@ -3,6 +3,7 @@ Public Class PlugInTests
     <Fact>
     Public Sub ButtonComesWithTheViewInTheRegistrysLanguageAndGoesAtLogoff()
         Dim session As New Session("DE")
+        Assert.Equal(11, session.AM.ActVersion)
         session.App.ShowView(Nothing)
         Dim bar As Act.UI.Core.CommandBar = session.App.Explorer.CommandBarCollection("Contact Detail Toolbar")
         Assert.Equal("CompanyBuilder - Erstellt neue Firmen für noch nicht zugewiesene Kontakte.", bar.ControlCollection("CompanyBuilder").ToolTipText)
@@ -15,6 +16,7 @@ Public Class PlugInTests
     Public Sub ClickWithKeyNotValidShowsTheLicenceMessageThenTheWindow()
         Dim session As New Session("US")
         session.App.ShowView(Nothing)
+        Assert.Equal("CompanyBuilder - Builds new companies for unassigned contacts.", session.App.Explorer.CommandBarCollection(0).ControlCollection("CompanyBuilder").ToolTipText)
         session.AM.gLicenser.KeyNotValid = True
         Dim seen As List(Of Form) = Session.Dialogs(Sub() session.App.RunCommand("CompanyBuilder"))
         Assert.Equal(2, seen.Count)

@@ -5,6 +5,13 @@ Public Class WindowTests
         Return String.Join(", ", table.Select.Where(Function(r) Not IsDBNull(r(0))).Select(Function(r) r(0).ToString & ">" & r(1).ToString))
     End Function
 
+    Private Shared Sub ChooseEveryOption(ByVal window As formMain)
+        window.optAll.Checked = True
+        window.chkEditExisting.Checked = True
+        window.chkMoreThanOne.Checked = True
+        window.chkSpecialGroup.Checked = True
+    End Sub
+
     <Theory>
     <InlineData("DE", "Öffnen", "Kontakt")>
     <InlineData("NL", "Open", "Contact")>
@@ -28,10 +35,7 @@ Public Class WindowTests
         Dim session As New Session("US")
         Dim window As formMain = session.OpenWindow
         Assert.True(window.optCurrentLookup.Checked)
-        window.optAll.Checked = True
-        window.chkEditExisting.Checked = True
-        window.chkMoreThanOne.Checked = True
-        window.chkSpecialGroup.Checked = True
+        ChooseEveryOption(window)
         window.Close()
         Dim ini As String = File.ReadAllText(Session.IniFile)
         Assert.Contains("ModeContacts=0", ini)
@@ -76,10 +80,7 @@ Public Class WindowTests
     Public Sub ResetRestoresTheDefaultsAndForgetsTheProfile()
         Dim session As New Session("US")
         Dim window As formMain = session.OpenWindow
-        window.optAll.Checked = True
-        window.chkEditExisting.Checked = True
-        window.chkMoreThanOne.Checked = True
-        window.chkSpecialGroup.Checked = True
+        ChooseEveryOption(window)
         CType(window.Grid.DataSource, DataSet).Tables(0).Rows.Add("TBL_CONTACT.BUSINESS_PHONE", "TBL_COMPANY.PHONE")
         session.AM.Config.LastProfile = "/tmp/some.cbx"
         window.cmdReset.PerformClick()

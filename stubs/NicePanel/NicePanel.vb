@@ -111,8 +111,8 @@ Namespace PureComponents.NicePanel
         Public Property Style As New PanelStyle With {.ContainerStyle = New ContainerStyle, .FooterStyle = New PanelHeaderStyle, .HeaderStyle = New PanelHeaderStyle}
         Private _HeaderText As String
         Private _FooterText As String
-        Private ReadOnly CloseBox As New Button With {.Text = "x", .Size = New Size(20, 18), .Visible = False}
-        Private ReadOnly MinimizeBox As New Button With {.Text = "_", .Size = New Size(20, 18), .Visible = False}
+        Private ReadOnly CloseBox As New Button With {.Text = "x", .Size = New Size(24, 22), .Padding = Padding.Empty, .BackColor = SystemColors.Control, .ForeColor = Color.Black, .Visible = False}
+        Private ReadOnly MinimizeBox As New Button With {.Text = "-", .Size = New Size(24, 22), .Padding = Padding.Empty, .BackColor = SystemColors.Control, .ForeColor = Color.Black, .Visible = False}
 
         Public Sub New()
             ResizeRedraw = True
@@ -162,8 +162,8 @@ Namespace PureComponents.NicePanel
 
         Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
             MyBase.OnLayout(e)
-            CloseBox.Location = New Point(Width - 24, 4)
-            MinimizeBox.Location = New Point(Width - 46, 4)
+            CloseBox.Location = New Point(Width - CloseBox.Width - 4, 4)
+            MinimizeBox.Location = New Point(CloseBox.Left - MinimizeBox.Width - 2, 4)
         End Sub
 
         Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
