@@ -130,7 +130,7 @@ Friend Class ActManager
                     Arr.Add("Firmenliste Toolbar")
                     Arr.Add("Company List Toolbar")
                     Arr.Add("Knoppenbalk Bedrijvenlijst")
-                    Arr.Add("Barra de herramientas Detalles de empresa")
+                    Arr.Add("Barra de herramientas de lista de empresas")
                     Return GetCommandBar(Arr)
 
                 Case enumNames.CompanyDetailView

@@ -256,7 +256,7 @@ Partial Friend Class formMain
         End If
 
         ProgBar.Minimum = 0
-        ProgBar.Maximum = ConList.Count - 1
+        ProgBar.Maximum = Math.Max(ConList.Count - 1, 0)
 
         ' Walks every contact of the chosen scope. Each contact with a company name triggers its
         ' own lookup, so several contacts of one group may run the same grouping again.

@@ -10,6 +10,11 @@ Public Class PlugInTests
         session.App.Logoff()
         Assert.Null(bar.ControlCollection("CompanyBuilder"))
         Assert.False(session.App.RunCommand("CompanyBuilder"))
+
+        For Each name As String In {"Barra de herramientas Detalles de empresa", "Barra de herramientas de lista de empresas"}
+            session.App.Explorer.CommandBarCollection.Add(New Act.UI.Core.CommandBar With {.Name = name})
+        Next
+        Assert.Equal("Barra de herramientas de lista de empresas", session.AM(enumNames.CompanyListToolBar))
     End Sub
 
     <Fact>

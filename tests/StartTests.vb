@@ -66,6 +66,8 @@ Public Class StartTests
     Public Sub CurrentLookupAndCurrentContactLimitTheContacts()
         Dim session As New Session("US", "Anna;Acme", "Tom;Acme", "Max;Alpha", "Ada;Amber")
         Dim window As formMain = session.OpenWindow
+        session.App.ApplicationState.CurrentContactList = New ContactList(New Contact() {})
+        Assert.Single(Start(window))
         session.App.ApplicationState.CurrentContactList = New ContactList({session.Contact("Anna")})
         session.App.ApplicationState.CurrentContact = session.Contact("Max")
         Start(window)
