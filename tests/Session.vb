@@ -56,6 +56,11 @@ Friend Class Session
         Return XDocument.Load(DatabaseFile).Root.Elements("TBL_COMPANY").ToList
     End Function
 
+    ''' <summary>The window's field mapping, the table its grid shows.</summary>
+    Public Shared Function Mappings(ByVal window As formMain) As DataTable
+        Return CType(window.Grid.DataSource, DataSet).Tables(0)
+    End Function
+
     ''' <summary>The plug-in's window, open and loaded.</summary>
     Public Function OpenWindow() As formMain
         Dim window As New formMain(AM)

@@ -5,7 +5,7 @@ Public Class StartTests
     ''' <summary>Maps contact fields to company fields, then runs Start; gives the message boxes it showed.</summary>
     Private Shared Function Start(ByVal window As formMain, ByVal ParamArray mapping() As String) As List(Of Form)
         For Each pair As String In mapping
-            CType(window.Grid.DataSource, DataSet).Tables(0).Rows.Add(pair.Split(">"c))
+            Session.Mappings(window).Rows.Add(pair.Split(">"c))
         Next
         Return Session.Dialogs(AddressOf window.cmdStart.PerformClick)
     End Function

@@ -1,8 +1,7 @@
 Public Class WindowTests
 
     Private Shared Function Rows(ByVal window As formMain) As String
-        Dim table As DataTable = CType(window.Grid.DataSource, DataSet).Tables(0)
-        Return String.Join(", ", table.Select.Where(Function(r) Not IsDBNull(r(0))).Select(Function(r) r(0).ToString & ">" & r(1).ToString))
+        Return String.Join(", ", Session.Mappings(window).Select.Where(Function(r) Not IsDBNull(r(0))).Select(Function(r) r(0).ToString & ">" & r(1).ToString))
     End Function
 
     Private Shared Sub ChooseEveryOption(ByVal window As formMain)
@@ -59,12 +58,12 @@ Public Class WindowTests
         Dim session As New Session("US")
         Dim profile As String = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString & ".cbx")
         Dim window As formMain = session.OpenWindow
-        CType(window.Grid.DataSource, DataSet).Tables(0).Rows.Add("TBL_CONTACT.BUSINESS_PHONE", "TBL_COMPANY.PHONE")
-        CType(window.Grid.DataSource, DataSet).Tables(0).Rows.Add("TBL_CONTACT.BUSINESS_CITY", "TBL_COMPANY.CITY")
+        Session.Mappings(window).Rows.Add("TBL_CONTACT.BUSINESS_PHONE", "TBL_COMPANY.PHONE")
+        Session.Mappings(window).Rows.Add("TBL_CONTACT.BUSINESS_CITY", "TBL_COMPANY.CITY")
         window.SaveFileDialog.FileName = profile
         Session.Dialogs(AddressOf window.cmdSave.PerformClick, Sub(dialog) dialog.AcceptButton.PerformClick())
         Assert.True(File.Exists(profile))
-        CType(window.Grid.DataSource, DataSet).Tables(0).Clear()
+        Session.Mappings(window).Clear()
 
         window.OpenFileDialog.FileName = profile
         Session.Dialogs(AddressOf window.cmdOpen.PerformClick, Sub(dialog) dialog.AcceptButton.PerformClick())
@@ -81,7 +80,7 @@ Public Class WindowTests
         Dim session As New Session("US")
         Dim window As formMain = session.OpenWindow
         ChooseEveryOption(window)
-        CType(window.Grid.DataSource, DataSet).Tables(0).Rows.Add("TBL_CONTACT.BUSINESS_PHONE", "TBL_COMPANY.PHONE")
+        Session.Mappings(window).Rows.Add("TBL_CONTACT.BUSINESS_PHONE", "TBL_COMPANY.PHONE")
         session.AM.Config.LastProfile = "/tmp/some.cbx"
         window.cmdReset.PerformClick()
         Assert.True(window.optCurrentLookup.Checked)
