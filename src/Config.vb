@@ -30,9 +30,9 @@ Friend Class Config
         ' A missing key defaults to "1"; Val gives 0 for non-numeric text.
         ModeContacts = Val(INIRead("Config", "ModeContacts", "1"))
         ' Only the exact text "1" is True; "true" or "yes" read as False.
-        CheckRefresh = CBool(IIf(INIRead("Config", "CheckRefresh", "0") = "1", True, False))
-        MoreThanOne = CBool(IIf(INIRead("Config", "MoreThanOne", "0") = "1", True, False))
-        SpecialGroup = CBool(IIf(INIRead("Config", "SpecialGroup", "0") = "1", True, False))
+        CheckRefresh = INIRead("Config", "CheckRefresh", "0") = "1"
+        MoreThanOne = INIRead("Config", "MoreThanOne", "0") = "1"
+        SpecialGroup = INIRead("Config", "SpecialGroup", "0") = "1"
     End Sub
     Sub WriteConfig()
         INIWrite("Config", "LastProfile", LastProfile)
@@ -71,9 +71,7 @@ Friend Class Config
     End Function
 
     Private Function IniWriteString(ByVal Sektion As String, ByVal Titel As String, ByVal Inhalt As String, ByVal Datei As String) As Integer
-        Dim TempReg As Integer
-        TempReg = WritePrivateProfileString(Sektion, Titel, Inhalt, Datei)
-        IniWriteString = TempReg
+        IniWriteString = WritePrivateProfileString(Sektion, Titel, Inhalt, Datei)
     End Function
 
 End Class
