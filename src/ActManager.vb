@@ -87,7 +87,6 @@ Friend Class ActManager
     ''' </summary>
     Default ReadOnly Property ActNames(ByVal Names As enumNames) As String
         Get
-            Dim Ret As String
             Dim Arr As New ArrayList
             Select Case Names
                 Case enumNames.ContactDetailToolBar
@@ -206,8 +205,7 @@ Friend Class ActManager
     End Sub
 
     Public Function GetIconFromRessource(ByVal IconName As String) As Icon
-        Dim ico As New Icon(GetFromRessource(IconName))
-        Return ico
+        Return New Icon(GetFromRessource(IconName))
     End Function
 
     Public Function GetImageFromRessource(ByVal ImageName As String) As Image
